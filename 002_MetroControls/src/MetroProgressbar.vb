@@ -1,0 +1,154 @@
+Imports System.ComponentModel.Design
+Imports System.Drawing.Design
+Imports System.ComponentModel
+Imports System.Windows.Forms.Design
+Imports System.Drawing.Drawing2D
+Imports System.Windows.Forms
+Imports System.Drawing
+
+''' <summary>
+''' Flat progress bar that draws a fill, a darkened background and an optional 1 px border.
+''' </summary>
+<ToolboxBitmap(GetType(System.Windows.Forms.ProgressBar))> _
+Public Class MetroProgressbar
+    Inherits System.Windows.Forms.Control
+
+    Private va As Integer = 0
+    Private vb As Integer = 100
+    Private vc As Boolean = True
+    Private vd As Color = Color.Black
+    Private ve As Color = Color.Green
+    Private vf As Color
+
+    Public Sub New()
+        SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+        DoubleBuffered = True
+        BackColorChanged()
+    End Sub
+
+    <Description("Gibt den Fortschritt der Progressbar an.")> _
+    Public Property Value As Integer
+        Set(ByVal value As Integer)
+            ' Only the upper bound is checked here. On failure the stored value stays unchanged
+            ' and no repaint happens.
+            If value <= Maximum Then
+                va = value
+            Else
+                Throw New Exception(StringDecoder.DecodeString(-379441549))
+            End If
+            Me.Invalidate()
+        End Set
+        Get
+            Return va
+        End Get
+    End Property
+
+    <Description("Gibt den maximalen Fortschritt der Progressbar an.")> _
+    Public Property Maximum As Integer
+        Set(ByVal value As Integer)
+            ' Maximum may not drop below the current Value.
+            If value >= va Then
+                vb = value
+            Else
+                Throw New Exception(StringDecoder.DecodeString(-379441549))
+            End If
+        End Set
+        Get
+            Return vb
+        End Get
+    End Property
+
+    <Description("Gibt an der Fortschrittsbalken umrandet werden soll.")> _
+    Public Property DrawBorders As Boolean
+        Set(ByVal d As Boolean)
+            vc = d
+            Me.Invalidate()
+        End Set
+        Get
+            Return vc
+        End Get
+    End Property
+
+    <Description("Gibt die Farbe der Umrandung an.")> _
+    Public Property BorderColor As Color
+        Set(ByVal value As Color)
+            vd = value
+            Me.Invalidate()
+        End Set
+        Get
+            Return vd
+        End Get
+    End Property
+
+    <Description("Gibt die Farbe des Fortschritts an.")> _
+    Public Property Color As Color
+        Set(ByVal value As Color)
+            ve = value
+            Me.Invalidate()
+        End Set
+        Get
+            Return ve
+        End Get
+    End Property
+
+
+    <Description("Gibt die Hintergrundfarbe des Fortschrittsbalken an.")> _
+    Public Property BackColorNormal As Color
+        Set(ByVal value As Color)
+            vf = value
+            Me.Invalidate()
+        End Set
+        Get
+            Return vf
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Darkens each channel of BackColor by 20, floored at 0. For example (30, 10, 200) becomes
+    ''' (10, 0, 180). It runs in the constructor so vf is set before the first paint.
+    ''' </summary>
+    Private Sub BackColorChanged()
+        Dim by As Integer = 20
+        Dim lR As Integer = (Me.BackColor.R - by)
+        Dim lG As Integer = (Me.BackColor.G - by)
+        Dim lB As Integer = (Me.BackColor.B - by)
+        If lR < 0 Then lR = 0
+        If lG < 0 Then lG = 0
+        If lB < 0 Then lB = 0
+        vf = Color.FromArgb(lR, lG, lB)
+    End Sub
+
+    ''' <summary>
+    ''' Recomputes vf, replacing any colour set earlier through BackColorNormal.
+    ''' </summary>
+    Protected Overrides Sub OnBackColorChanged(e As EventArgs)
+        Dim by As Integer = 20
+        Dim lR As Integer = (Me.BackColor.R - by)
+        Dim lG As Integer = (Me.BackColor.G - by)
+        Dim lB As Integer = (Me.BackColor.B - by)
+        If lR < 0 Then lR = 0
+        If lG < 0 Then lG = 0
+        If lB < 0 Then lB = 0
+        vf = Color.FromArgb(lR, lG, lB)
+        MyBase.OnBackColorChanged(e)
+    End Sub
+
+    Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        Dim g As Graphics = e.Graphics
+        ' The division is floating point, so the fraction is not truncated. Two pixels are taken
+        ' off to leave room for the 1 px border on each side. For example, Value 25, Maximum 100
+        ' and Width 202 give 50 px.
+        Dim x As Double = (Value / Maximum) * (Me.Width - 2)
+        g.Clear(vf)
+        ' The 40-alpha black overlay darkens the cleared background a bit more.
+        g.FillRectangle(New SolidBrush(Color.FromArgb(40, Color.Black)), New Rectangle(0, 0, Width - 1, Height - 1))
+        ' A zero or negative width is not drawn.
+        If x > 0 Then
+            g.FillRectangle(New SolidBrush(ve), New Rectangle(1, 1, CInt(x), Me.Height - 2))
+        End If
+        ' The border is drawn last so it sits on top of the fill.
+        If vc = True Then g.DrawRectangle(New Pen(vd), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        MyBase.OnPaint(e)
+    End Sub
+
+End Class
