@@ -67,7 +67,7 @@ Module functions
     Sub prüfen()
         Dim options As String
         If My.Computer.FileSystem.DirectoryExists(mydocuments & "\Euro Truck Simulator 2\mod") Then
-            options = My.Computer.FileSystem.ReadAllText(mydocuments & "\Kestrel Software\Dieselupdater\options.st")
+            options = My.Computer.FileSystem.ReadAllText(mydocuments & "\RenroNor\Dieselupdater\options.st")
             If options.Contains("real: true") Then
                 modifikation = "true"
                 daten_einsetzen()
@@ -192,12 +192,13 @@ Module functions
     Sub sprache_initialisieren()
         Dim sprache As String = ""
         Try
-            sprache = My.Computer.FileSystem.ReadAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\Kestrel Software\Dieselupdater\sprache.st")
+            sprache = My.Computer.FileSystem.ReadAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\RenroNor\Dieselupdater\sprache.st")
         Catch ex As Exception
-            My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\Kestrel Software\Dieselupdater\sprache.st", "English", False)
+            sprache = "English"
+            My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\RenroNor\Dieselupdater\sprache.st", sprache, False)
         End Try
-        System.IO.File.WriteAllText(mydocuments & "\Kestrel Software\Dieselupdater\Multilanguage.txt", My.Resources.Multilanguage)
-        ml.setFile(functions.mydocuments & "\Kestrel Software\Dieselupdater\Multilanguage.txt", False)
+        System.IO.File.WriteAllText(mydocuments & "\RenroNor\Dieselupdater\Multilanguage.txt", My.Resources.Multilanguage)
+        ml.setFile(functions.mydocuments & "\RenroNor\Dieselupdater\Multilanguage.txt", False)
 
         If sprache.Contains("English") Then
             ml.setLang("English")

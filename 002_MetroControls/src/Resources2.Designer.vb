@@ -1,6 +1,7 @@
 Option Strict On
 Option Explicit On
 
+Namespace My.Resources
 
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
@@ -58,4 +59,14 @@ Friend Module Resources2
         Dim obj As Object = ResourceManager.GetObject("vclose", resourceCulture)
         Return CType(obj, System.Drawing.Bitmap)
     End Function
+
+    '''<summary>
+    '''  Looks up a localized string similar to Segoe UI.
+    '''</summary>
+    Friend ReadOnly Property kDefaultProgramFont() As String
+        Get
+            Return ResourceManager.GetString("kDefaultProgramFont", resourceCulture)
+        End Get
+    End Property
 End Module
+End Namespace

@@ -1,0 +1,3 @@
+Public Class Changelog
+
+End Class

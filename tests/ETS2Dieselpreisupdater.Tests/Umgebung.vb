@@ -1,0 +1,139 @@
+Imports System.Collections.Concurrent
+Imports System.Threading
+Imports Programm = ETS2_Dieselpreisupdater.My.MyProject
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Alle Testklassen laufen in dieser Sammlung; an ihrem Ende wird der Webserver beendet.
+''' </summary>
+<CollectionDefinition("Programm")>
+Public Class ProgrammSammlung
+    Implements ICollectionFixture(Of ServerEnde)
+End Class
+
+Public Class ServerEnde
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Beenden()
+    End Sub
+End Class
+
+''' <summary>
+''' Gemeinsame Umgebung der Tests: ein UI-Thread für alle Formulare, der Stand-in-Webserver auf dem
+''' Port aus http_proxy, leere Ordner unter HOME und das Schließen von Meldungsfenstern.
+''' </summary>
+Module Umgebung
+    Public ReadOnly Home As String = Environment.GetEnvironmentVariable("HOME")
+    Public ReadOnly Programmordner As String = Path.Combine(Home, "RenroNor", "Dieselupdater")
+    Public ReadOnly Modordner As String = Path.Combine(Home, "Euro Truck Simulator 2", "mod")
+    Public ReadOnly Www As String = Path.Combine(Path.GetTempPath(), "dieselpreise-www-" & Process.GetCurrentProcess().Id)
+
+    ''' <summary>Texte der Meldungen, die während eines Tests gezeigt und geschlossen wurden.</summary>
+    Public ReadOnly Meldungen As New List(Of String)
+
+    Private ReadOnly auftraege As New BlockingCollection(Of Action)
+    Private server As Process
+
+    ''' <summary>Startet UI-Thread und Webserver beim ersten Aufruf.</summary>
+    Private Sub Vorbereiten()
+        If server IsNot Nothing Then Exit Sub
+        Dim ui As New Thread(Sub()
+                                 For Each auftrag In auftraege.GetConsumingEnumerable()
+                                     auftrag()
+                                 Next
+                             End Sub) With {.IsBackground = True}
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Run(Sub()
+                Dim timer As New Windows.Forms.Timer With {.Interval = 50}
+                AddHandler timer.Tick, AddressOf MeldungenSchliessen
+                timer.Start()
+            End Sub)
+        Version("1.0.0.0")
+        Dim port = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Port
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/StubServer/bin/Debug/net48/StubServer.exe")
+        server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & Www & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        server.StandardOutput.ReadLine()
+    End Sub
+
+    Sub Beenden()
+        If server IsNot Nothing Then server.Kill()
+    End Sub
+
+    ''' <summary>Führt a auf dem UI-Thread aus und gibt dessen Ausnahme weiter.</summary>
+    Sub Run(ByVal a As Action)
+        Dim fehler As Exception = Nothing
+        Using fertig As New ManualResetEventSlim
+            auftraege.Add(Sub()
+                              Try
+                                  a()
+                              Catch ex As Exception
+                                  fehler = ex
+                              End Try
+                              fertig.Set()
+                          End Sub)
+            fertig.Wait()
+        End Using
+        If fehler IsNot Nothing Then Throw New Exception(fehler.Message, fehler)
+    End Sub
+
+    ''' <summary>Die Version, die der Update-Server in version.txt meldet.</summary>
+    Sub Version(ByVal v As String)
+        Dim datei = Path.Combine(Www, "downloads", "dieselpreisupdater", "version.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(datei))
+        File.WriteAllText(datei, v)
+    End Sub
+
+    ''' <summary>Schließt alle Formulare des Programms und leert die Ordner unter HOME.</summary>
+    Sub Zuruecksetzen()
+        Vorbereiten()
+        Run(Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                    f.Close()
+                Next
+                Programm.Forms.Form1 = Nothing
+                Programm.Forms.Optionen = Nothing
+                Programm.Forms.Info = Nothing
+                Programm.Forms.Changelog = Nothing
+                Application.DoEvents()
+            End Sub)
+        For Each ordner In {Path.Combine(Home, "RenroNor"), Path.Combine(Home, "Euro Truck Simulator 2")}
+            If Directory.Exists(ordner) Then Directory.Delete(ordner, True)
+        Next
+        Version("1.0.0.0")
+        functions.isfunction = "none"
+        functions.Update_stat = "n/a"
+        SyncLock Meldungen
+            Meldungen.Clear()
+        End SyncLock
+    End Sub
+
+    ''' <summary>Lässt das Programm laufen, bis die wartenden Ereignisse verarbeitet sind.</summary>
+    Sub Warten(Optional ByVal ms As Integer = 300)
+        Dim ende = DateTime.Now.AddMilliseconds(ms)
+        While DateTime.Now < ende
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>Schreibt options.st und sprache.st wie nach dem Einrichten.</summary>
+    Sub Einrichten(ByVal optionen As String, Optional ByVal sprache As String = "English")
+        Directory.CreateDirectory(Programmordner)
+        File.WriteAllText(Path.Combine(Programmordner, "options.st"), optionen)
+        File.WriteAllText(Path.Combine(Programmordner, "sprache.st"), sprache)
+    End Sub
+
+    Private Sub MeldungenSchliessen(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                SyncLock Meldungen
+                    Meldungen.Add(CStr(text))
+                End SyncLock
+                f.Close()
+            End If
+        Next
+    End Sub
+End Module
