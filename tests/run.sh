@@ -6,5 +6,5 @@ cd "$(dirname "$0")/.."
 dotnet build Dieselpreisupdater.slnx
 home="$PWD/tests/.home"
 rm -rf "$home" && mkdir -p "$home"
-HOME="$home" MONO_IOMAP=all http_proxy=http://127.0.0.1:8081 MONO_BROWSER_ENGINE=webkit \
+HOME="$home" MONO_IOMAP=all http_proxy=http://127.0.0.1:8081 MONO_BROWSER_ENGINE=webkit MONO_PATH="$PWD/stubs/mono-webkit/bin/Debug/net48" \
     xvfb-run -a -s "-screen 0 1024x768x24" dotnet test Dieselpreisupdater.slnx --no-build "$@"

@@ -97,13 +97,13 @@ Module Umgebung
                 Programm.Forms.Info = Nothing
                 Programm.Forms.Changelog = Nothing
                 Application.DoEvents()
+                functions.isfunction = "none"
+                functions.Update_stat = "n/a"
             End Sub)
         For Each ordner In {Path.Combine(Home, "RenroNor"), Path.Combine(Home, "Euro Truck Simulator 2")}
             If Directory.Exists(ordner) Then Directory.Delete(ordner, True)
         Next
         Version("1.0.0.0")
-        functions.isfunction = "none"
-        functions.Update_stat = "n/a"
         SyncLock Meldungen
             Meldungen.Clear()
         End SyncLock
@@ -117,6 +117,34 @@ Module Umgebung
             Thread.Sleep(10)
         End While
     End Sub
+
+    ''' <summary>Führt SQL auf der Datenbank von stubs/db.sh aus und gibt die Ausgabe zurück.</summary>
+    Function Sql(ByVal text As String) As String
+        Dim socket = If(Environment.GetEnvironmentVariable("DIESELPREISE_DB_SOCKET"), "/tmp/dieselpreise-db/mysqld.sock")
+        Dim start As New ProcessStartInfo("mariadb", "--socket=""" & socket & """ -u root --batch --skip-column-names dieselpreise") With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
+        Using mariadb = Process.Start(start)
+            mariadb.StandardInput.Write(text)
+            mariadb.StandardInput.Close()
+            Dim ausgabe = mariadb.StandardOutput.ReadToEnd()
+            mariadb.WaitForExit()
+            Return ausgabe
+        End Using
+    End Function
+
+    ''' <summary>Klickt ein Steuerelement so, wie WinForms einen Mausklick meldet.</summary>
+    Sub Klicken(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Verarbeitet Ereignisse, bis die Bedingung gilt (höchstens 20 s).</summary>
+    Function WartenBis(ByVal bedingung As Func(Of Boolean)) As Boolean
+        Dim ende = DateTime.Now.AddSeconds(20)
+        While Not bedingung() AndAlso DateTime.Now < ende
+            Warten(50)
+        End While
+        Return bedingung()
+    End Function
 
     ''' <summary>Schreibt options.st und sprache.st wie nach dem Einrichten.</summary>
     Sub Einrichten(ByVal optionen As String, Optional ByVal sprache As String = "English")
