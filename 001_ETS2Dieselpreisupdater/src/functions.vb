@@ -179,7 +179,7 @@ Module functions
 
         If ergebnis > My.Application.Info.Version.ToString Then
             'Sofern neue Version erkannt wurde.'
-
+            Update_stat = "yes"
             Changelog.Show()
             Form1.Close()
         Else

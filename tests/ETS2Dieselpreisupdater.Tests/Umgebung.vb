@@ -134,7 +134,7 @@ Module Umgebung
 
     ''' <summary>Klickt ein Steuerelement so, wie WinForms einen Mausklick meldet.</summary>
     Sub Klicken(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+        Ausloesen(c, "OnClick", EventArgs.Empty)
     End Sub
 
     ''' <summary>Verarbeitet Ereignisse, bis die Bedingung gilt (höchstens 20 s).</summary>
@@ -153,6 +153,11 @@ Module Umgebung
         File.WriteAllText(Path.Combine(Programmordner, "sprache.st"), sprache)
     End Sub
 
+    ''' <summary>Löst ein geschütztes On...-Ereignis eines Steuerelements aus, wie WinForms es meldet.</summary>
+    Sub Ausloesen(ByVal c As Control, ByVal ereignis As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(ereignis, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
     Private Sub MeldungenSchliessen(ByVal sender As Object, ByVal e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
@@ -161,6 +166,8 @@ Module Umgebung
                     Meldungen.Add(CStr(text))
                 End SyncLock
                 f.Close()
+            ElseIf f.GetType().Name = "DialogForm" Then
+                CType(f.AcceptButton, Button).PerformClick()
             End If
         Next
     End Sub
