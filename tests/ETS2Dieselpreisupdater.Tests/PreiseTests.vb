@@ -12,9 +12,8 @@ Public Class PreiseTests
 
     Public Sub New()
         Zuruecksetzen()
-        For i = 0 To laender.Length - 1
-            Umgebung.Sql("UPDATE spritpreise SET preis = 2." & (101 + i) & " WHERE land = '" & laender(i) & "'")
-        Next
+        ' Neue Preise 2.101 ... 2.112 in der Reihenfolge der Länder.
+        Umgebung.Sql("UPDATE spritpreise p JOIN (SELECT land, ROW_NUMBER() OVER (ORDER BY land) AS nr FROM spritpreise) r USING (land) SET p.preis = 2.100 + r.nr / 1000")
         File.Delete(Path.Combine(spielordner, "bin", "win_x86", "gestartet.log"))
     End Sub
 
@@ -38,18 +37,21 @@ Public Class PreiseTests
         Next
     End Sub
 
+    ''' <summary>Klickt "Dieselpreise updaten..." und wartet auf die Meldung.</summary>
+    Private Sub Updaten()
+        Programm.Forms.Form1.Show()
+        Warten()
+        Klicken(Programm.Forms.Form1.MetroPanelCategoryH2)
+        Assert.True(WartenBis(Function() Meldungen.Count > 0))
+    End Sub
+
     <Theory>
     <InlineData("real: false", "zDieselpreise.zip")>
     <InlineData("real: true", "zDieselpreise_extended.zip")>
     Public Sub DieselpreiseUpdaten_SchreibtDiePreiseDerTabelleInsArchiv(ByVal real As String, ByVal archiv As String)
         Einrichten(real & vbCrLf & "ets: " & spielordner)
         Directory.CreateDirectory(Modordner)
-        Run(Sub()
-                Programm.Forms.Form1.Show()
-                Warten()
-                Klicken(Programm.Forms.Form1.MetroPanelCategoryH2)
-                Assert.True(WartenBis(Function() Meldungen.Count > 0))
-            End Sub)
+        Run(AddressOf Updaten)
         Assert.Equal({"The diesel prices have been updated."}, Meldungen)
         PreiseGeschrieben(archiv)
         Assert.False(Directory.Exists(Path.Combine(Modordner, Path.GetFileNameWithoutExtension(archiv))))
@@ -58,12 +60,7 @@ Public Class PreiseTests
     <Fact>
     Public Sub DieselpreiseUpdaten_OhneModordner_MeldetFehlerUndSchreibtNichts()
         Einrichten("real: false" & vbCrLf & "ets: " & spielordner)
-        Run(Sub()
-                Programm.Forms.Form1.Show()
-                Warten()
-                Klicken(Programm.Forms.Form1.MetroPanelCategoryH2)
-                Assert.True(WartenBis(Function() Meldungen.Count > 0))
-            End Sub)
+        Run(AddressOf Updaten)
         Assert.Equal({"The mod folder of Euro Truck Simulator 2 was not found."}, Meldungen)
         Assert.False(File.Exists(Path.Combine(Modordner, "zDieselpreise.zip")))
     End Sub

@@ -118,19 +118,15 @@ Module Umgebung
         End While
     End Sub
 
-    ''' <summary>Führt SQL auf der Datenbank von stubs/db.sh aus und gibt die Ausgabe zurück.</summary>
-    Function Sql(ByVal text As String) As String
+    ''' <summary>Führt SQL auf der Datenbank von stubs/db.sh aus.</summary>
+    Sub Sql(ByVal text As String)
         Dim socket = If(Environment.GetEnvironmentVariable("DIESELPREISE_DB_SOCKET"), "/tmp/dieselpreise-db/mysqld.sock")
-        Dim start As New ProcessStartInfo("mariadb", "--socket=""" & socket & """ -u root --batch --skip-column-names dieselpreise") With {
-            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
-        Using mariadb = Process.Start(start)
+        Using mariadb = Process.Start(New ProcessStartInfo("mariadb", "--socket=""" & socket & """ -u root dieselpreise") With {.UseShellExecute = False, .RedirectStandardInput = True})
             mariadb.StandardInput.Write(text)
             mariadb.StandardInput.Close()
-            Dim ausgabe = mariadb.StandardOutput.ReadToEnd()
             mariadb.WaitForExit()
-            Return ausgabe
         End Using
-    End Function
+    End Sub
 
     ''' <summary>Klickt ein Steuerelement so, wie WinForms einen Mausklick meldet.</summary>
     Sub Klicken(ByVal c As Control)
