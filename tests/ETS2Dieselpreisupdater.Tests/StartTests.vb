@@ -11,7 +11,9 @@ Public Class StartTests
 
     <Fact>
     Public Sub Start_LaedtForm1MitDenTextenDerSprachdatei()
-        Einrichten("real: false" & vbCrLf & "ets: /spiele/Euro Truck Simulator 2")
+        ' Ohne sprache.st, wie beim ersten Start: die Vorgabe English gilt.
+        Directory.CreateDirectory(Programmordner)
+        File.WriteAllText(Path.Combine(Programmordner, "options.st"), "real: false" & vbCrLf & "ets: /spiele/Euro Truck Simulator 2")
         Dim titel = "", ueberschrift = "", kachel = ""
         Run(Sub()
                 Dim timer As New Timer With {.Interval = 1500}
