@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My
 
     'Das Programm endet erst, wenn alle Formulare geschlossen sind (Changelog bleibt nach Form1.Close offen).
