@@ -8,7 +8,7 @@ Imports Programm = ETS2_Dieselpreisupdater.My.MyProject
 <Collection("Programm")>
 Public Class PreiseTests
     Private ReadOnly laender As String() = {"austria", "belgium", "czech", "france", "germany", "italy", "luxembourg", "netherlands", "poland", "slovakia", "switzerland", "uk"}
-    Private ReadOnly spielordner As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/game/Euro Truck Simulator 2"))
+    Private ReadOnly spielordner As String = Path.Combine(Stubs, "game", "Euro Truck Simulator 2")
 
     Public Sub New()
         Zuruecksetzen()

@@ -27,6 +27,7 @@ Module Umgebung
     Public ReadOnly Home As String = Environment.GetEnvironmentVariable("HOME")
     Public ReadOnly Programmordner As String = Path.Combine(Home, "RenroNor", "Dieselupdater")
     Public ReadOnly Modordner As String = Path.Combine(Home, "Euro Truck Simulator 2", "mod")
+    Public ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs"))
     Public ReadOnly Www As String = Path.Combine(Path.GetTempPath(), "dieselpreise-www-" & Process.GetCurrentProcess().Id)
 
     ''' <summary>Texte der Meldungen, die während eines Tests gezeigt und geschlossen wurden.</summary>
@@ -50,9 +51,8 @@ Module Umgebung
                 AddHandler timer.Tick, AddressOf MeldungenSchliessen
                 timer.Start()
             End Sub)
-        Version("1.0.0.0")
         Dim port = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Port
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/StubServer/bin/Debug/net48/StubServer.exe")
+        Dim exe = Path.Combine(Stubs, "StubServer/bin/Debug/net48/StubServer.exe")
         server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & Www & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         server.StandardOutput.ReadLine()
     End Sub
