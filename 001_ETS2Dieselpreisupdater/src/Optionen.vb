@@ -32,7 +32,7 @@ Public Class Optionen
         End If
         Dim sw As New System.IO.StreamWriter([file])
         For Each line In lines
-            sw.WriteLine(line)
+            sw.Write(line & vbCrLf)
         Next
         sw.Flush()
         sw.Close()

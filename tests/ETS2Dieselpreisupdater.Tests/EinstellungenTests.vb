@@ -80,11 +80,11 @@ Public Class EinstellungenTests
                 Klicken(Programm.Forms.Optionen.MetroPanelSelection1)
                 Assert.True(Programm.Forms.Optionen.MetroPanelSelection1.Checked)
             End Sub)
-        Assert.Equal("real: true", File.ReadAllLines(optionenDatei)(0))
+        Assert.Equal("real: true" & vbCrLf & "ets: " & spielordner & vbCrLf, File.ReadAllText(optionenDatei))
         Assert.False(File.Exists(normal))
         Assert.True(File.Exists(extended))
         Run(Sub() Klicken(Programm.Forms.Optionen.MetroPanelSelection1))
-        Assert.Equal("real: false", File.ReadAllLines(optionenDatei)(0))
+        Assert.Equal("real: false" & vbCrLf & "ets: " & spielordner & vbCrLf, File.ReadAllText(optionenDatei))
         Assert.False(File.Exists(extended))
     End Sub
 
