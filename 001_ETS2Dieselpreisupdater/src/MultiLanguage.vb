@@ -25,11 +25,11 @@ Public Class MultiLanguage
         Dim sText() As String
 
         If sFile = "" Then
-            ' Uses UTF-7 like getLangs, so the saved line and the combo entries compare equal in
-            ' button_Click.
-            sText = System.IO.File.ReadAllLines(gLangFile, System.Text.Encoding.UTF7)
+            ' Uses UTF-8 like getLangs and getML, so the saved line, the combo entries and the set
+            ' names compare equal.
+            sText = System.IO.File.ReadAllLines(gLangFile, System.Text.Encoding.UTF8)
         Else
-            sText = System.IO.File.ReadAllLines(sFile, System.Text.Encoding.UTF7)
+            sText = System.IO.File.ReadAllLines(sFile, System.Text.Encoding.UTF8)
         End If
 
         ' The first line holds the saved language; an empty file throws here.
@@ -50,7 +50,7 @@ Public Class MultiLanguage
             list.Add("Error")
             Return list
         End If
-        Dim strArray() As String = System.IO.File.ReadAllLines(sFile, System.Text.Encoding.UTF7)
+        Dim strArray() As String = System.IO.File.ReadAllLines(sFile, System.Text.Encoding.UTF8)
         Dim lastBracketPos As Integer
         For i As Integer = 0 To UBound(strArray)
             If strArray(i).StartsWith(";[") Then
@@ -109,7 +109,7 @@ Public Class MultiLanguage
             Dim beginPos As Integer = -1
 
             For i = 1 To UBound(langArray)
-                If langArray(i).StartsWith(";[" & gLang) Then beginPos = i
+                If langArray(i).StartsWith(";[") AndAlso Trim(Split(langArray(i).Substring(2), "//")(0)) = Trim(gLang) Then beginPos = i
             Next
 
             If beginPos = -1 Then
@@ -132,16 +132,15 @@ Public Class MultiLanguage
                     Dim sTemp() As String = Split(langArray(i), "=")
 
                     If Trim(sTemp(0)) = Trim(sExpression) Then
-                        If UBound(sVariables) >= 0 Then
-                            ' Placeholders are filled before the "//" cut, so a "//" inside an
-                            ' argument also cuts the text. On a count mismatch the result is
-                            ' "Error".
-                            sTemp(1) = replaceParameters(sVariables, sTemp(1))
-                        End If
-
                         Dim lastBracketPos As Integer = sTemp(1).IndexOf("//")
                         If lastBracketPos <> -1 Then
                             sTemp(1) = sTemp(1).Substring(0, lastBracketPos)
+                        End If
+
+                        If UBound(sVariables) >= 0 Then
+                            ' Placeholders are filled after the "//" cut, so a "//" inside an
+                            ' argument stays. On a count mismatch the result is "Error".
+                            sTemp(1) = replaceParameters(sVariables, sTemp(1))
                         End If
 
                         ' "%n" in the file becomes a line break, for example "A%nB" gives two
@@ -187,8 +186,8 @@ Public Class MultiLanguage
 
         'Start counting
         iAnzahl = 0
-        ' The search starts at index 1. The loop ends after at most 1001 matches.
-        iPos = 0
+        ' The search starts at index 0. The loop ends after at most 1001 matches.
+        iPos = -1
         For i As Integer = 0 To 1000
             iPos = sContent.IndexOf(";[", iPos + 1)
 
@@ -200,7 +199,7 @@ Public Class MultiLanguage
         Next
 
         'Return
-        Return iAnzahl + 1
+        Return iAnzahl
     End Function
 
     Public Function getVarCount(ByVal data As String) As Integer

@@ -17,7 +17,7 @@ Public Class Optionen
 
     ''' <summary>
     ''' Replaces the 1-based line line__1 and rewrites the whole file with CRLF endings. The line is
-    ''' replaced only when the file has more lines than line__1; otherwise the file is rewritten
+    ''' replaced only when the file has at least line__1 lines; otherwise the file is rewritten
     ''' unchanged.
     ''' </summary>
     Private Sub ChangeLine(file As String, line__1 As UInt32, newvalue As String)
@@ -27,7 +27,7 @@ Public Class Optionen
             lines.Add(sr.ReadLine())
         End While
         sr.Close()
-        If (lines.Count() > line__1) Then
+        If (lines.Count() >= line__1) Then
             lines(line__1 - 1) = newvalue
         End If
         Dim sw As New System.IO.StreamWriter([file])
@@ -55,6 +55,7 @@ Public Class Optionen
         Catch ex As Exception
         End Try
         text = text.Replace("ets: ", "")
+        text = text.Replace(vbCrLf, "")
         TextBox1.Text = text
         Dim spr As String = ""
         spr = My.Computer.FileSystem.ReadAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString + "\RenroNor\Dieselupdater\sprache.st")

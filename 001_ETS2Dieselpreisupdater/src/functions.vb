@@ -161,7 +161,7 @@ Module functions
             lines.Add(reader.ReadLine())
         End While
         reader.Close()
-        If lines.Count > line__1 Then lines(CInt(line__1) - 1) = newvalue
+        If lines.Count >= line__1 Then lines(CInt(line__1) - 1) = newvalue
         Dim writer As New IO.StreamWriter(file)
         For Each line In lines
             writer.WriteLine(line)
@@ -177,7 +177,7 @@ Module functions
         Dim ergebnis As String
         ergebnis = internet.DownloadString("http://updates.example/downloads/dieselpreisupdater/version.txt")
 
-        If ergebnis > My.Application.Info.Version.ToString Then
+        If New Version(ergebnis) > My.Application.Info.Version Then
             'Sofern neue Version erkannt wurde.'
             Update_stat = "yes"
             Changelog.Show()

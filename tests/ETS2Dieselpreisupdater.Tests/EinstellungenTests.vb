@@ -106,6 +106,7 @@ Public Class EinstellungenTests
     <Theory>
     <InlineData("1.0.0.0", False)>
     <InlineData("1.0.0.1", True)>
+    <InlineData("1.0.0.0" & vbLf, False)>
     Public Sub NachUpdatesSuchen_MeldetKeinUpdateOderZeigtChangelog(ByVal version As String, ByVal neuer As Boolean)
         Einrichten("real: false" & vbCrLf & "ets: " & spielordner)
         Dim changelog = False
