@@ -19,7 +19,7 @@ Class BorderedTextBox
     Private _UseSystemPasswordChar As Boolean
     Private _Multiline As Boolean
     Private _Borders As Boolean = True
-    Private _BordersColor As Color
+    Private _BordersColor As Color = Color.Black
     Private TB As TextBox
     Private _BackColor As Color
 
@@ -171,6 +171,7 @@ Class BorderedTextBox
         If Not Controls.Contains(TB) Then
             Controls.Add(TB)
         End If
+        MyBase.OnParentChanged(e)
     End Sub
 
     Protected Overrides Sub OnBackColorChanged(ByVal e As System.EventArgs)
@@ -197,8 +198,12 @@ Class BorderedTextBox
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         Dim G As Graphics = e.Graphics
-        G.Clear(_BackColor)
-        G.DrawRectangle(Pens.Black, New Rectangle(0, 0, Width - 1, Height - 1))
+        G.Clear(BackColor)
+        If _Borders Then
+            Using BorderPen As New Pen(_BordersColor)
+                G.DrawRectangle(BorderPen, New Rectangle(0, 0, Width - 1, Height - 1))
+            End Using
+        End If
     End Sub
 
     Private Sub TB_Keydown(ByVal sender As Object, ByVal e As EventArgs)

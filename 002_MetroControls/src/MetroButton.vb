@@ -41,6 +41,8 @@ Public Class MetroButton
         ' FromArgb with three values gives alpha 255, so the shade is opaque even when BackColor
         ' is not.
         bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        ' The pressed, hover and border shades are derived from the start BackColor as well.
+        OnBackColorChanged(EventArgs.Empty)
 
         Me.Size = New Size(105, 27)
     End Sub
@@ -76,6 +78,7 @@ Public Class MetroButton
         End Get
         Set(ByVal value As Color)
             bp_BackgroundBorderNormal = value
+            Me.Invalidate()
         End Set
     End Property
 
@@ -218,7 +221,9 @@ Public Class MetroButton
         If Me.DrawBorders = True Then
             ' Width - 1 and Height - 1 keep the right and bottom edges of the one-pixel outline
             ' inside the control.
-            g.DrawRectangle(New Pen(Me.BorderColor), New Rectangle(0, 0, Width - 1, Height - 1))
+            Using BorderPen As New Pen(Me.BorderColor)
+                g.DrawRectangle(BorderPen, New Rectangle(0, 0, Width - 1, Height - 1))
+            End Using
         End If
 
         'Font mittig
@@ -227,7 +232,10 @@ Public Class MetroButton
         StringFormat.LineAlignment = StringAlignment.Center
         ' Text is drawn after the fill and outline so it stays on top, centered in both
         ' directions.
-        g.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), New Rectangle(0, 0, Width - 1, Height - 1), StringFormat)
+        Dim TextBrush As New SolidBrush(Me.ForeColor)
+        g.DrawString(Me.Text, Me.Font, TextBrush, New Rectangle(0, 0, Width - 1, Height - 1), StringFormat)
+        TextBrush.Dispose()
+        StringFormat.Dispose()
         ' This is called last so Paint event handlers draw over the finished face.
         MyBase.OnPaint(e)
     End Sub

@@ -36,6 +36,8 @@ Public Class MetroButtonSimple
         If DownG < 0 Then DownG = 0
         If DownB < 0 Then DownB = 0
         bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        ' The border shade is derived from the start BackColor as well.
+        OnBackColorChanged(EventArgs.Empty)
 
         Me.Size = New Size(122, 27)
     End Sub
@@ -49,6 +51,7 @@ Public Class MetroButtonSimple
         End Get
         Set(ByVal value As Color)
             bp_BackgroundBorderNormal = value
+            Me.Invalidate()
         End Set
     End Property
 
@@ -166,7 +169,9 @@ Public Class MetroButtonSimple
         'Zeichnen transparenter Rand
         If Me.DrawBorders = True Then
             ' Width - 1 and Height - 1 keep the one-pixel outline fully inside the control.
-            g.DrawRectangle(New Pen(BorderColor), New Rectangle(0, 0, Width - 1, Height - 1))
+            Using BorderPen As New Pen(BorderColor)
+                g.DrawRectangle(BorderPen, New Rectangle(0, 0, Width - 1, Height - 1))
+            End Using
         End If
 
         'Font mittig
@@ -174,7 +179,10 @@ Public Class MetroButtonSimple
         StringFormat.Alignment = StringAlignment.Center
         StringFormat.LineAlignment = StringAlignment.Center
         ' Text is drawn last, centered both ways, so it stays above the fill and outline.
-        g.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), New Rectangle(0, 0, Width - 1, Height - 1), StringFormat)
+        Dim TextBrush As New SolidBrush(Me.ForeColor)
+        g.DrawString(Me.Text, Me.Font, TextBrush, New Rectangle(0, 0, Width - 1, Height - 1), StringFormat)
+        TextBrush.Dispose()
+        StringFormat.Dispose()
         MyBase.OnPaint(e)
     End Sub
 

@@ -29,6 +29,7 @@ Public Class MetroContextMenuSimple
 
         'Draw MainBack
         G.FillRectangle(lGbr, New Rectangle(startpoint, Me.Size))
+        lGbr.Dispose()
 
         ' The base paint runs after the fill, so it draws over it.
         MyBase.OnPaint(e)

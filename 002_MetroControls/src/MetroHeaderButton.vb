@@ -64,6 +64,7 @@ Public Class MetroHeaderButton
         End Get
         Set(ByVal value As Color)
             bp_BackgroundLineChecked = value
+            Me.Invalidate()
         End Set
     End Property
 

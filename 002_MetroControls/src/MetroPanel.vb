@@ -233,15 +233,20 @@ Public Class MetroPanel
         New LinearGradientBrush(ColorRec, Color.Black, Color.Black, 0.0F)
         LinGrBrush.InterpolationColors = ColorBlend
         g.FillRectangle(LinGrBrush, ColorRec)
-        g.DrawString(TextHeadline, HeadlineFont, New SolidBrush(Me.ForeColor), New Point(8, 5))
+        LinGrBrush.Dispose()
+        Dim TextBrush As New SolidBrush(Me.ForeColor)
+        g.DrawString(TextHeadline, HeadlineFont, TextBrush, New Point(8, 5))
         ' The subline wraps inside a box inset from the edges; for a 200 by 100 panel it is 175 by
         ' 50 starting at (12,35).
-        g.DrawString(TextSubline, SubTextFont, New SolidBrush(Me.ForeColor), New Rectangle(12, 35, Width - 25, Height - 50))
+        g.DrawString(TextSubline, SubTextFont, TextBrush, New Rectangle(12, 35, Width - 25, Height - 50))
+        TextBrush.Dispose()
 
         If DrawBorders = True Then
             ' Width-1 and Height-1 keep the one-pixel outline inside the client area; the pen
             ' draws one pixel beyond the given size.
-            g.DrawRectangle(New Pen(BorderColor), 0, 0, Width - 1, Height - 1)
+            Using BorderPen As New Pen(BorderColor)
+                g.DrawRectangle(BorderPen, 0, 0, Width - 1, Height - 1)
+            End Using
         End If
         ' The base call comes last so Paint event handlers draw on top of the gradient, text and
         ' border.

@@ -212,25 +212,31 @@ Public Class MetroPanelCategoryH
         Dim LinearGradient As New LinearGradientBrush(gradientRectElFinal, Color.Black, Color.Black, 0F)
         LinearGradient.InterpolationColors = ColorBlend
         G.FillRectangle(LinearGradient, gradientRectElFinal)
+        LinearGradient.Dispose()
 
         Dim PenLine As New Pen(LineColor, LineSize)
         ' The pen is centred on x = 1, so with LineSize 4 it covers x -1 to 3 and only about
         ' three pixels show. This class draws its accent line down the left edge.
         G.DrawLine(PenLine, 1, 1, 1, Height - 1)
+        PenLine.Dispose()
 
         'Cat - Context
-        G.DrawString(TextHeadline, HeadlineFont, New SolidBrush(ForeColor), New Point(8, 5))
+        Dim TextBrush As New SolidBrush(ForeColor)
+        G.DrawString(TextHeadline, HeadlineFont, TextBrush, New Point(8, 5))
         ' At the default 275 x 64 the sub-line box is 250 x 14 pixels from (12, 35). Longer
         ' text wraps and is clipped to that box.
-        G.DrawString(TextSubline, SubTextFont, New SolidBrush(ForeColor), New Rectangle(12, 35, Width - 25, Height - 50))
+        G.DrawString(TextSubline, SubTextFont, TextBrush, New Rectangle(12, 35, Width - 25, Height - 50))
+        TextBrush.Dispose()
 
         'Optionale Border
         If DrawBorders Then
+            Dim BorderPen As New Pen(_borderColor)
             For i = 0 To 0
                 ' Width - 1 and Height - 1 keep the right and bottom edges inside the control.
                 ' At 275 x 64 the outline covers x 0 to 274 and y 0 to 63.
-                G.DrawRectangle(New Pen(_borderColor), New Rectangle(i, 0, Width - 1, Height - 1))
+                G.DrawRectangle(BorderPen, New Rectangle(i, 0, Width - 1, Height - 1))
             Next
+            BorderPen.Dispose()
         End If
 
         ' Called last so that Paint event handlers draw on top of the tile.
@@ -431,24 +437,30 @@ Public Class MetroPanelCategoryV
         Dim LinearGradient As New LinearGradientBrush(gradientRectElFinal, Color.Black, Color.Black, 0F)
         LinearGradient.InterpolationColors = ColorBlend
         G.FillRectangle(LinearGradient, gradientRectElFinal)
+        LinearGradient.Dispose()
 
         Dim PenLine As New Pen(LineColor, LineSize)
         ' The pen is centred on y = 1, so with LineSize 4 it covers y -1 to 3 and only about
         ' three pixels show. This class draws its accent line along the top edge.
         G.DrawLine(PenLine, 1, 1, Width - 1, 1)
+        PenLine.Dispose()
 
         'Cat - Context
-        G.DrawString(TextHeadline, HeadlineFont, New SolidBrush(ForeColor), New Point(8, 5))
+        Dim TextBrush As New SolidBrush(ForeColor)
+        G.DrawString(TextHeadline, HeadlineFont, TextBrush, New Point(8, 5))
         ' At the default 275 x 64 the sub-line box is 250 x 14 pixels from (12, 35). Longer
         ' text wraps and is clipped to that box.
-        G.DrawString(TextSubline, SubTextFont, New SolidBrush(ForeColor), New Rectangle(12, 35, Width - 25, Height - 50))
+        G.DrawString(TextSubline, SubTextFont, TextBrush, New Rectangle(12, 35, Width - 25, Height - 50))
+        TextBrush.Dispose()
 
         'Optionale Border
         If DrawBorders Then
+            Dim BorderPen As New Pen(_borderColor)
             For i = 0 To 0
                 ' Width - 1 and Height - 1 keep the right and bottom edges inside the control.
-                G.DrawRectangle(New Pen(_borderColor), New Rectangle(i, 0, Width - 1, Height - 1))
+                G.DrawRectangle(BorderPen, New Rectangle(i, 0, Width - 1, Height - 1))
             Next
+            BorderPen.Dispose()
         End If
 
         MyBase.OnPaint(e)

@@ -184,12 +184,16 @@ Public Class MetroPanelSelection
         End If
 
         'Cat - Context
-        G.DrawString(TextHeadline, HeadlineFont, New SolidBrush(ForeColor), New Point(8, 5))
-        G.DrawString(TextSubline, SubTextFont, New SolidBrush(ForeColor), New Rectangle(12, 35, Width - 25, Height - 50))
+        Dim TextBrush As New SolidBrush(ForeColor)
+        G.DrawString(TextHeadline, HeadlineFont, TextBrush, New Point(8, 5))
+        G.DrawString(TextSubline, SubTextFont, TextBrush, New Rectangle(12, 35, Width - 25, Height - 50))
+        TextBrush.Dispose()
 
         'Optionale Border
         If DrawBorders Then
-            G.DrawRectangle(New Pen(_borderColor), New Rectangle(0, 0, Width - 1, Height - 1))
+            Using BorderPen As New Pen(_borderColor)
+                G.DrawRectangle(BorderPen, New Rectangle(0, 0, Width - 1, Height - 1))
+            End Using
         End If
 
         MyBase.OnPaint(e)

@@ -141,13 +141,21 @@ Public Class MetroProgressbar
         Dim x As Double = (Value / Maximum) * (Me.Width - 2)
         g.Clear(vf)
         ' The 40-alpha black overlay darkens the cleared background a bit more.
-        g.FillRectangle(New SolidBrush(Color.FromArgb(40, Color.Black)), New Rectangle(0, 0, Width - 1, Height - 1))
+        Using Overlay As New SolidBrush(Color.FromArgb(40, Color.Black))
+            g.FillRectangle(Overlay, New Rectangle(0, 0, Width - 1, Height - 1))
+        End Using
         ' A zero or negative width is not drawn.
         If x > 0 Then
-            g.FillRectangle(New SolidBrush(ve), New Rectangle(1, 1, CInt(x), Me.Height - 2))
+            Using Fill As New SolidBrush(ve)
+                g.FillRectangle(Fill, New Rectangle(1, 1, CInt(x), Me.Height - 2))
+            End Using
         End If
         ' The border is drawn last so it sits on top of the fill.
-        If vc = True Then g.DrawRectangle(New Pen(vd), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+        If vc = True Then
+            Using BorderPen As New Pen(vd)
+                g.DrawRectangle(BorderPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            End Using
+        End If
         MyBase.OnPaint(e)
     End Sub
 

@@ -71,6 +71,7 @@ Public Class MetroStatusStrip
         Dim LGBrush As New LinearGradientBrush(GradientDrawingSize, Color.Black, Color.Black, 0)
         LGBrush.InterpolationColors = GradientBlend
         g.FillRectangle(LGBrush, GradientDrawingSize)
+        LGBrush.Dispose()
 
         ' The base paint runs after the fill so the items draw on top of it.
         MyBase.OnPaint(e)

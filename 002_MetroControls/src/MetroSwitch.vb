@@ -226,6 +226,7 @@ Public Class MetroSwitch
         brushFill.InterpolationColors = col
 
         G.FillRectangle(brushFill, rectAll)
+        brushFill.Dispose()
 
         Dim pen1 As New Pen(Me.BorderColor, 1)
 
@@ -259,6 +260,7 @@ Public Class MetroSwitch
             G.DrawRectangle(New Pen(mBorderColor), New Rectangle(0, 0, (Me.Width - 1), (Me.Height - 1)))
 
         End If
+        pen1.Dispose()
         MyBase.OnPaint(e)
 
     End Sub

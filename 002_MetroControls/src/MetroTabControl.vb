@@ -429,7 +429,7 @@ Public Class MetroTabControl
 
         ' The temporary Graphics and bitmap are disposed only after their content has been copied
         ' to e.Graphics.
-        e.Graphics.DrawImageUnscaled(bmp.Clone(), 0, 0)
+        e.Graphics.DrawImageUnscaled(bmp, 0, 0)
         graphics.Dispose()
         bmp.Dispose()
     End Sub
@@ -470,6 +470,9 @@ Public Class MetroTabControl
             x = scr.Width
             oGraphics.DrawImage(b1, New Rectangle(x, 0, scr.Width, scr.Height))
             oGraphics.DrawImage(b2, New Rectangle(x - dst.Width, 0, dst.Width, dst.Height))
+            oGraphics.Dispose()
+            b1.Dispose()
+            b2.Dispose()
 
             Me.SelectedTab = dst
             For Each aCtrl As Control In dst.Controls
@@ -517,6 +520,9 @@ Public Class MetroTabControl
             x = 0 - scr.Width
             oGraphics.DrawImage(b1, New Rectangle(x, 0, scr.Width, scr.Height))
             oGraphics.DrawImage(b2, New Rectangle(x + dst.Width, 0, dst.Width, dst.Height))
+            oGraphics.Dispose()
+            b1.Dispose()
+            b2.Dispose()
 
             Me.SelectedTab = dst
             For Each aCtrl As Control In dst.Controls
@@ -537,10 +543,12 @@ Public Class MetroTabControl
     ''' being left. Moving to a higher index slides right; an equal or lower index slides left.
     ''' </summary>
     Protected Overrides Sub OnSelecting(ByVal e As TabControlCancelEventArgs)
+        ' Raises Selecting first; a handler that cancels the switch also stops the slide.
+        MyBase.OnSelecting(e)
 
         ' Animation failures are swallowed, so the tab switch still happens without the slide.
         Try
-            If DoAnimation Then
+            If DoAnimation AndAlso Not e.Cancel Then
                 If lastTabIndex < e.TabPageIndex Then
                     AnimationRightScroll(TabPages.Item(lastTabIndex), TabPages.Item(e.TabPageIndex))
                 Else
@@ -557,6 +565,7 @@ Public Class MetroTabControl
     ''' after the animation is switched back on the value can be stale until the next deselect.
     ''' </summary>
     Protected Overrides Sub OnDeselecting(ByVal e As TabControlCancelEventArgs)
+        MyBase.OnDeselecting(e)
 
         Try
             If DoAnimation Then

@@ -347,14 +347,17 @@ Public Class MetroTracker
             ' The buffer holds at most Width / 2 samples because each sample takes 2 pixels, so
             ' width 200 gives 100 samples. Once it is full, entries shift left, the oldest is
             ' dropped and the newest goes last.
-            If object_data.Count < Width / 2 Then
-                object_data.Add(n_Value)
-            Else
-                For i As Integer = 0 To object_data.Count - 2
-                    object_data(i) = object_data(i + 1)
-                Next
-                object_data(object_data.Count - 1) = n_Value
-            End If
+            ' OnResize shortens the buffer on the UI thread, so both hold its lock.
+            SyncLock object_data
+                If object_data.Count < Width / 2 Then
+                    object_data.Add(n_Value)
+                Else
+                    For i As Integer = 0 To object_data.Count - 2
+                        object_data(i) = object_data(i + 1)
+                    Next
+                    object_data(object_data.Count - 1) = n_Value
+                End If
+            End SyncLock
 
             Me.Invalidate()
             ' The enum value is the pause in milliseconds, so Slow takes one sample per second.
@@ -411,8 +414,13 @@ Public Class MetroTracker
         If DrawBorders Then
             ' Width - 1 and Height - 1 keep the right and bottom edges inside the control, since
             ' DrawRectangle covers one pixel more than the given size.
-            e.Graphics.DrawRectangle(New Pen(n_borderColor), New Rectangle(New Point(0, 0), New Size(Width - 1, Height - 1)))
+            Using BorderPen As New Pen(n_borderColor)
+                e.Graphics.DrawRectangle(BorderPen, New Rectangle(New Point(0, 0), New Size(Width - 1, Height - 1)))
+            End Using
         End If
+        gridPen.Dispose()
+        linePen1.Dispose()
+        linePen2.Dispose()
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -425,6 +433,7 @@ Public Class MetroTracker
             e.Graphics.FillRectangle(b1, New Rectangle( _
                                      0, CInt((Maximum - UpperRange) / (Maximum - Minimum) * Height), _
                                      Width, CInt((UpperRange - LowerRange) / (Maximum - Minimum) * Height)))
+            b1.Dispose()
         Else
             If Not UseCostumBackGround Then
                 ' Alpha 64 is about 25 percent opaque white.
@@ -433,6 +442,7 @@ Public Class MetroTracker
                 e.Graphics.FillRectangle(b1, New Rectangle( _
                                          0, CInt((Maximum - UpperRange) / (Maximum - Minimum) * Height), _
                                          Width, CInt((UpperRange - LowerRange) / (Maximum - Minimum) * Height)))
+                b1.Dispose()
             End If
 
         End If
@@ -443,9 +453,11 @@ Public Class MetroTracker
 
         ' Shrinking drops the oldest samples so the buffer fits the new width, so 100 samples at
         ' width 100 lose the first 50. After growing, the sampling loop refills the buffer.
-        If object_data.Count > Width / 2 Then
-            object_data.RemoveRange(0, object_data.Count - CInt(Width / 2))
-        End If
+        SyncLock object_data
+            If object_data.Count > Width / 2 Then
+                object_data.RemoveRange(0, object_data.Count - CInt(Width / 2))
+            End If
+        End SyncLock
     End Sub
 #End Region
 

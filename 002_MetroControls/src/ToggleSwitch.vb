@@ -46,6 +46,11 @@ Class ToggleSwitch
 
         End If
 
+        penBlue.Dispose()
+        penGray.Dispose()
+        brushBlue.Dispose()
+        brushGray.Dispose()
+
         MyBase.OnPaint(e)
     End Sub
 

@@ -39,6 +39,10 @@ Public Class MetroControlsTests
                 Gleich(Color.FromArgb(0, 230, 10), b.BackgroundColorNormal)
                 Gleich(Color.FromArgb(0, 220, 0), b.BackgroundColorPressed)
                 Gleich(Color.FromArgb(10, 240, 20), b.BackgroundColorHover)
+                Dim standard As New MetroButton
+                Dim c = standard.BackColor
+                Ausloesen(standard, "OnMouseEnter", EventArgs.Empty)
+                Gleich(Color.FromArgb(c.R - 10, c.G - 10, c.B - 10), Farbe(standard, 5, 5))
             End Sub)
     End Sub
 
@@ -128,6 +132,33 @@ Public Class MetroControlsTests
                 Assert.Equal(TabAlignment.Left, tabs.Alignment)
             End Sub)
         Assert.Equal(2, Meldungen.Count)
+    End Sub
+
+    <Fact>
+    Public Sub MetroTabControl_WechselMeldetDeselectingUndSelecting()
+        Dim ereignisse As New List(Of String)
+        Run(Sub()
+                Using form As New Form With {.ClientSize = New Size(400, 200)}
+                    Dim tabs As New MetroTabControl With {.Dock = DockStyle.Fill}
+                    tabs.TabPages.Add("1")
+                    tabs.TabPages.Add("2")
+                    form.Controls.Add(tabs)
+                    form.Show()
+                    Warten()
+                    AddHandler tabs.Deselecting, Sub(s, e) ereignisse.Add("ab " & e.TabPageIndex)
+                    AddHandler tabs.Selecting, Sub(s, e)
+                                                   ereignisse.Add("zu " & e.TabPageIndex)
+                                                   e.Cancel = ereignisse.Count > 2
+                                               End Sub
+                    tabs.SelectedIndex = 1
+                    Warten()
+                    Assert.Equal(1, tabs.SelectedIndex)
+                    tabs.SelectedIndex = 0
+                    Warten()
+                    Assert.Equal(1, tabs.SelectedIndex)
+                End Using
+            End Sub)
+        Assert.Equal({"ab 0", "zu 1", "ab 1", "zu 0"}, ereignisse)
     End Sub
 
     <Fact>
