@@ -21,7 +21,7 @@ Public Class MetroStatusStrip
         Busy
         Custom
     End Enum
-    Private vl As CurrentStatus
+    Private _status As CurrentStatus
     Public Sub New()
         Me.BackColor = Color.FromArgb(0, 122, 204)
         Me.ForeColor = Color.White
@@ -30,11 +30,11 @@ Public Class MetroStatusStrip
     End Sub
     Public Property Status As CurrentStatus
         Set(v As CurrentStatus)
-            vl = v
+            _status = v
             Me.Invalidate()
         End Set
         Get
-            Return vl
+            Return _status
         End Get
     End Property
 
@@ -48,18 +48,18 @@ Public Class MetroStatusStrip
 
         ' The fixed states also write BackColor during paint. After switching back to Custom,
         ' the last fixed colour stays.
-        If vl = CurrentStatus.Normal Then
+        If _status = CurrentStatus.Normal Then
             GradientColors = New Color() {Color.FromArgb(0, 122, 204), Color.FromArgb(0, 122, 204), Color.FromArgb(0, 122, 204)}
             GradientBlend.Colors = GradientColors
             Me.BackColor = Color.FromArgb(0, 122, 204)
-        ElseIf vl = CurrentStatus.Custom Then
+        ElseIf _status = CurrentStatus.Custom Then
             GradientColors = New Color() {Me.BackColor, Me.BackColor, Me.BackColor}
             GradientBlend.Colors = GradientColors
-        ElseIf vl = CurrentStatus.Finished Then
+        ElseIf _status = CurrentStatus.Finished Then
             GradientColors = New Color() {Color.FromArgb(202, 81, 0), Color.FromArgb(202, 81, 0), Color.FromArgb(202, 81, 0)}
             GradientBlend.Colors = GradientColors
             Me.BackColor = Color.FromArgb(202, 81, 0)
-        ElseIf vl = CurrentStatus.Busy Then
+        ElseIf _status = CurrentStatus.Busy Then
             GradientColors = New Color() {Color.FromArgb(104, 33, 122), Color.FromArgb(104, 33, 122), Color.FromArgb(104, 33, 122)}
             GradientBlend.Colors = GradientColors
             Me.BackColor = Color.FromArgb(104, 33, 122)
