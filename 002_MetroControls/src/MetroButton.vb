@@ -11,9 +11,9 @@ Public Class MetroButton
     Inherits Control
 
 #Region "Variables"
-    Private bp_BackgroundBorderHover As Color
-    Private bp_BackgroundBorderPressed As Color
-    Private bp_BackgroundBorderNormal As Color
+    Private bp_BackgroundColorHover As Color
+    Private bp_BackgroundColorPressed As Color
+    Private bp_BackgroundColorNormal As Color
     Private bp_BorderEnabled As Boolean = True
     Private bp_BorderColor As Color
     ''' <summary>
@@ -40,7 +40,7 @@ Public Class MetroButton
         If DownB < 0 Then DownB = 0
         ' FromArgb with three values gives alpha 255, so the shade is opaque even when BackColor
         ' is not.
-        bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
         ' The pressed, hover and border shades are derived from the start BackColor as well.
         OnBackColorChanged(EventArgs.Empty)
 
@@ -52,10 +52,10 @@ Public Class MetroButton
     <Description("Gibt die Farbe des Buttons an, wenn der Hover-Effekt aktiv ist.")> _
     Public Property BackgroundColorHover() As Color
         Get
-            Return bp_BackgroundBorderHover
+            Return bp_BackgroundColorHover
         End Get
         Set(ByVal value As Color)
-            bp_BackgroundBorderHover = value
+            bp_BackgroundColorHover = value
             Me.Invalidate()
         End Set
     End Property
@@ -63,10 +63,10 @@ Public Class MetroButton
     <Description("Gibt die Farbe des Buttons an, wenn der Pressed-Effekt aktiv ist.")> _
     Public Property BackgroundColorPressed() As Color
         Get
-            Return bp_BackgroundBorderPressed
+            Return bp_BackgroundColorPressed
         End Get
         Set(ByVal value As Color)
-            bp_BackgroundBorderPressed = value
+            bp_BackgroundColorPressed = value
             Me.Invalidate()
         End Set
     End Property
@@ -74,10 +74,10 @@ Public Class MetroButton
     <Description("Gibt die Farbe des Buttons an, wenn kein Effekt aktiv ist.")> _
     Public Property BackgroundColorNormal() As Color
         Get
-            Return bp_BackgroundBorderNormal
+            Return bp_BackgroundColorNormal
         End Get
         Set(ByVal value As Color)
-            bp_BackgroundBorderNormal = value
+            bp_BackgroundColorNormal = value
             Me.Invalidate()
         End Set
     End Property
@@ -110,10 +110,6 @@ Public Class MetroButton
 
     'Automatische Farben
     Protected Overrides Sub OnBackColorChanged(ByVal e As System.EventArgs)
-        Dim BaseR As Integer = Me.BackColor.R
-        Dim BaseG As Integer = Me.BackColor.G
-        Dim BaseB As Integer = Me.BackColor.B
-
         'Normal
         Dim NormalDown As Integer = 20
         ' Example for BackColor (104, 33, 122): normal (84, 13, 102), pressed (74, 3, 92), hover
@@ -126,35 +122,35 @@ Public Class MetroButton
         If DownB < 0 Then DownB = 0
         ' A BackColor change overwrites any value set earlier through BackgroundColorNormal,
         ' BackgroundColorPressed, BackgroundColorHover or BorderColor.
-        bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
 
         'Gedrückt
         Dim PressDown As Integer = 10
         ' Pressed and border are derived from the normal shade, not from BackColor. Unless
         ' clamped, they sit 30 below BackColor and are the same color.
-        DownR = bp_BackgroundBorderNormal.R - PressDown
-        DownG = bp_BackgroundBorderNormal.G - PressDown
-        DownB = bp_BackgroundBorderNormal.B - PressDown
+        DownR = bp_BackgroundColorNormal.R - PressDown
+        DownG = bp_BackgroundColorNormal.G - PressDown
+        DownB = bp_BackgroundColorNormal.B - PressDown
         If DownR < 0 Then DownR = 0
         If DownG < 0 Then DownG = 0
         If DownB < 0 Then DownB = 0
-        bp_BackgroundBorderPressed = Color.FromArgb(DownR, DownG, DownB)
+        bp_BackgroundColorPressed = Color.FromArgb(DownR, DownG, DownB)
 
         'Hervorgehoben
         Dim HoverUp As Integer = 10
-        Dim UpR As Integer = bp_BackgroundBorderNormal.R + HoverUp
-        Dim UpG As Integer = bp_BackgroundBorderNormal.G + HoverUp
-        Dim UpB As Integer = bp_BackgroundBorderNormal.B + HoverUp
+        Dim UpR As Integer = bp_BackgroundColorNormal.R + HoverUp
+        Dim UpG As Integer = bp_BackgroundColorNormal.G + HoverUp
+        Dim UpB As Integer = bp_BackgroundColorNormal.B + HoverUp
         If UpR > 255 Then UpR = 255
         If UpG > 255 Then UpG = 255
         If UpB > 255 Then UpB = 255
-        bp_BackgroundBorderHover = Color.FromArgb(UpR, UpG, UpB)
+        bp_BackgroundColorHover = Color.FromArgb(UpR, UpG, UpB)
 
         'Border
         Dim BorderDown As Integer = 10
-        DownR = bp_BackgroundBorderNormal.R - BorderDown
-        DownG = bp_BackgroundBorderNormal.G - BorderDown
-        DownB = bp_BackgroundBorderNormal.B - BorderDown
+        DownR = bp_BackgroundColorNormal.R - BorderDown
+        DownG = bp_BackgroundColorNormal.G - BorderDown
+        DownB = bp_BackgroundColorNormal.B - BorderDown
         If DownR < 0 Then DownR = 0
         If DownG < 0 Then DownG = 0
         If DownB < 0 Then DownB = 0
@@ -208,13 +204,10 @@ Public Class MetroButton
                 ' Clear fills the whole surface, so the shade covers whatever was painted as
                 ' background.
                 g.Clear(Me.BackgroundColorHover)
-                Exit Select
             Case MouseState.Down
                 g.Clear(Me.BackgroundColorPressed)
-                Exit Select
             Case MouseState.None
                 g.Clear(Me.BackgroundColorNormal)
-                Exit Select
         End Select
 
         'Zeichnen transparenter Rand

@@ -10,7 +10,7 @@ Public Class MetroButtonSimple
     Inherits Control
 
 #Region "Variables"
-    Private bp_BackgroundBorderNormal As Color
+    Private bp_BackgroundColorNormal As Color
     Private bp_BorderEnabled As Boolean = True
     Private bp_BorderColor As Color
     ''' <summary>
@@ -35,7 +35,7 @@ Public Class MetroButtonSimple
         If DownR < 0 Then DownR = 0
         If DownG < 0 Then DownG = 0
         If DownB < 0 Then DownB = 0
-        bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
         ' The border shade is derived from the start BackColor as well.
         OnBackColorChanged(EventArgs.Empty)
 
@@ -47,10 +47,10 @@ Public Class MetroButtonSimple
     <Description("Gibt die Farbe des Buttons an, wenn kein Effekt aktiv ist.")> _
     Public Property BackgroundColorNormal() As Color
         Get
-            Return bp_BackgroundBorderNormal
+            Return bp_BackgroundColorNormal
         End Get
         Set(ByVal value As Color)
-            bp_BackgroundBorderNormal = value
+            bp_BackgroundColorNormal = value
             Me.Invalidate()
         End Set
     End Property
@@ -83,10 +83,6 @@ Public Class MetroButtonSimple
 
     'Automatische Farben
     Protected Overrides Sub OnBackColorChanged(ByVal e As System.EventArgs)
-        Dim BaseR As Integer = Me.BackColor.R
-        Dim BaseG As Integer = Me.BackColor.G
-        Dim BaseB As Integer = Me.BackColor.B
-
         Dim NormalDown As Integer = 20
         Dim DownR As Integer = Me.BackColor.R - NormalDown
         Dim DownG As Integer = Me.BackColor.G - NormalDown
@@ -96,16 +92,16 @@ Public Class MetroButtonSimple
         If DownB < 0 Then DownB = 0
         ' A BackColor change overwrites any value set earlier through BackgroundColorNormal or
         ' BorderColor.
-        bp_BackgroundBorderNormal = Color.FromArgb(DownR, DownG, DownB)
+        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
 
         'Border
         Dim BorderDown As Integer = 20
         ' The border drops another 20 from the normal shade, 40 below BackColor in total. For
         ' (104, 33, 122) that gives normal (84, 13, 102) and border (64, 0, 82), with green
         ' clamped at 0.
-        DownR = bp_BackgroundBorderNormal.R - BorderDown
-        DownG = bp_BackgroundBorderNormal.G - BorderDown
-        DownB = bp_BackgroundBorderNormal.B - BorderDown
+        DownR = bp_BackgroundColorNormal.R - BorderDown
+        DownG = bp_BackgroundColorNormal.G - BorderDown
+        DownB = bp_BackgroundColorNormal.B - BorderDown
         If DownR < 0 Then DownR = 0
         If DownG < 0 Then DownG = 0
         If DownB < 0 Then DownB = 0
@@ -157,13 +153,10 @@ Public Class MetroButtonSimple
             ' All three cases use BackgroundColorNormal, so hover and press give no visual change.
             Case MouseState.Over
                 g.Clear(Me.BackgroundColorNormal)
-                Exit Select
             Case MouseState.Down
                 g.Clear(Me.BackgroundColorNormal)
-                Exit Select
             Case MouseState.None
                 g.Clear(Me.BackgroundColorNormal)
-                Exit Select
         End Select
 
         'Zeichnen transparenter Rand

@@ -13,8 +13,8 @@ Public Class MetroPanel
     End Sub
 #Region "Properties"
 
-    Private _BaseColor As Color = Color.White
-    Private _BaseColor2 As Color = Color.White
+    Private _BackColor2 As Color = Color.White
+    Private _BackColor3 As Color = Color.White
     Private _TextHeadline As String = "Text-Header"
     Private _TextSubline As String = "Subline"
     Private _HeadlineFont As New Font("Segoe UI", 16)
@@ -34,19 +34,19 @@ Public Class MetroPanel
     <Description("Gibt die zweite Hintergrundfarbe für den Farbverlauf an.")> _
     Public Property BackColor2() As Color
         Get
-            Return _BaseColor
+            Return _BackColor2
         End Get
         Set(ByVal value As Color)
-            _BaseColor = value
+            _BackColor2 = value
         End Set
     End Property
     <Description("Gibt die dritte Hintergrundfarbe für den Farbverlauf an.")> _
     Public Property BackColor3() As Color
         Get
-            Return _BaseColor2
+            Return _BackColor3
         End Get
         Set(ByVal value As Color)
-            _BaseColor2 = value
+            _BackColor3 = value
         End Set
     End Property
 
@@ -199,8 +199,8 @@ Public Class MetroPanel
         If (bValue < 0) Then
             bValue = 0
         End If
-        _BaseColor2 = Color.FromArgb(rValue, gValue, bValue)
-        _BaseColor = Color.FromArgb(rValue, gValue, bValue)
+        _BackColor3 = Color.FromArgb(rValue, gValue, bValue)
+        _BackColor2 = Color.FromArgb(rValue, gValue, bValue)
         MyBase.OnBackColorChanged(e)
     End Sub
 #End Region
