@@ -32,7 +32,7 @@ Public Class MetroTabControl
 
     Private _selectedTabColor3 As Color = Color.FromArgb(255, 250, 214)
 
-    Private speed1 As Integer = 9
+    Private _speed As Integer = 9
 
     Private lastTabIndex As Integer
 
@@ -224,13 +224,13 @@ Public Class MetroTabControl
     ''' </summary>
     Public Property Speed() As Integer
         Get
-            Return speed1
+            Return _speed
         End Get
         Set(ByVal value As Integer)
             If value > 20 Or value < 1 Then
-                Dim msgResult As MsgBoxResult = MsgBox("The Speed must be smaller than 20 bigger than 1", MsgBoxStyle.OkOnly, Nothing)
+                MsgBox("The Speed must be smaller than 20 bigger than 1", MsgBoxStyle.OkOnly, Nothing)
             Else
-                speed1 = value
+                _speed = value
             End If
         End Set
     End Property
@@ -256,7 +256,7 @@ Public Class MetroTabControl
 
         ' Runs after the base settings, so these colors replace the field initializers. The
         ' setters call Invalidate before any handle exists.
-        VisualBasicConverter()
+        SetDefaultColors()
 
 
     End Sub
@@ -265,7 +265,7 @@ Public Class MetroTabControl
 
 #Region "Methods"
 
-    Private Sub VisualBasicConverter()
+    Private Sub SetDefaultColors()
 
         Me.SelectedTabBold = False
 
@@ -295,16 +295,14 @@ Public Class MetroTabControl
     ''' Returns a new pen on every call; the caller disposes it.
     ''' </summary>
     Public Function createPen(ByVal c As Color) As Pen
-        Dim pen = New Pen(c)
-        Return pen
+        Return New Pen(c)
     End Function
 
     ''' <summary>
     ''' Returns a new SolidBrush on every call; the caller disposes it.
     ''' </summary>
     Public Function createBrush(ByVal c As Color) As Brush
-        Dim brush = New SolidBrush(c)
-        Return brush
+        Return New SolidBrush(c)
     End Function
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
@@ -456,11 +454,11 @@ Public Class MetroTabControl
             Next
 
             ' Width rounded down to a multiple of the step. With width 500 and speed 9: 500 Mod 9
-            ' = 5, so tmp = 495 and frames run at 0, 9, …, 495.
-            Dim tmp As Integer = scr.Width - scr.Width Mod speed1
+            ' = 5, so slideWidth = 495 and frames run at 0, 9, …, 495.
+            Dim slideWidth As Integer = scr.Width - scr.Width Mod _speed
 
             Dim x As Integer
-            For x = 0 To tmp Step speed1
+            For x = 0 To slideWidth Step _speed
                 oGraphics.DrawImage(b1, New Rectangle(x, 0, scr.Width, scr.Height))
                 oGraphics.DrawImage(b2, New Rectangle(x - dst.Width, 0, dst.Width, dst.Height))
             Next
@@ -492,7 +490,7 @@ Public Class MetroTabControl
 
     ''' <summary>
     ''' Mirror of AnimationLeftScroll: the old page slides left and the new page enters from the
-    ''' right, using negative steps down to -tmp.
+    ''' right, using negative steps down to -slideWidth.
     ''' </summary>
     Private Sub AnimationRightScroll(ByVal scr As Control, ByVal dst As Control)
 
@@ -508,16 +506,16 @@ Public Class MetroTabControl
                 aCtrl.Hide()
             Next
 
-            Dim tmp As Integer = scr.Width - scr.Width Mod speed1
+            Dim slideWidth As Integer = scr.Width - scr.Width Mod _speed
 
             Dim x As Integer
-            ' The step is negative, so x counts down from 0 to -tmp.
-            For x = 0 To 0 - tmp Step 0 - speed1
+            ' The step is negative, so x counts down from 0 to -slideWidth.
+            For x = 0 To -slideWidth Step -_speed
                 oGraphics.DrawImage(b1, New Rectangle(x, 0, scr.Width, scr.Height))
                 oGraphics.DrawImage(b2, New Rectangle(x + dst.Width, 0, dst.Width, dst.Height))
             Next
 
-            x = 0 - scr.Width
+            x = -scr.Width
             oGraphics.DrawImage(b1, New Rectangle(x, 0, scr.Width, scr.Height))
             oGraphics.DrawImage(b2, New Rectangle(x + dst.Width, 0, dst.Width, dst.Height))
             oGraphics.Dispose()
