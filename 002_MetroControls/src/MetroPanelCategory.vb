@@ -6,7 +6,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Windows.Forms
 
 ''' <summary>
-''' MetroPanelCategoryH Step4
+''' MetroPanelCategoryH
 ''' </summary>
 <DefaultEvent("Click")>
 <ToolboxBitmap(GetType(Panel))>
@@ -191,7 +191,7 @@ Public Class MetroPanelCategoryH
         Dim G As Graphics = e.Graphics
         G.Clear(BackColor)
 
-        Dim gradientRectElFinal = New Rectangle(New Point(0, 0), Size)
+        Dim gradientRect = New Rectangle(New Point(0, 0), Size)
         Dim ColorBlend As New ColorBlend
         Select Case _mouseState
             Case MouseState.Down
@@ -209,9 +209,9 @@ Public Class MetroPanelCategoryH
         ' The two black colours are only placeholders that InterpolationColors replaces. The
         ' rectangle must have nonzero width and height, or the brush constructor throws, so
         ' the tile cannot paint at a size of zero.
-        Dim LinearGradient As New LinearGradientBrush(gradientRectElFinal, Color.Black, Color.Black, 0F)
+        Dim LinearGradient As New LinearGradientBrush(gradientRect, Color.Black, Color.Black, 0F)
         LinearGradient.InterpolationColors = ColorBlend
-        G.FillRectangle(LinearGradient, gradientRectElFinal)
+        G.FillRectangle(LinearGradient, gradientRect)
         LinearGradient.Dispose()
 
         Dim PenLine As New Pen(LineColor, LineSize)
@@ -248,7 +248,7 @@ Public Class MetroPanelCategoryH
 End Class
 
 ''' <summary>
-''' MetroPanelCategoryV Step4
+''' MetroPanelCategoryV
 ''' </summary>
 <DefaultEvent("Click")> _
 <ToolboxBitmap(GetType(Panel))> _
@@ -423,7 +423,7 @@ Public Class MetroPanelCategoryV
         Dim G As Graphics = e.Graphics
         G.Clear(BackColor)
 
-        Dim gradientRectElFinal = New Rectangle(New Point(0, 0), Size)
+        Dim gradientRect = New Rectangle(New Point(0, 0), Size)
         Dim ColorBlend As New ColorBlend
         Select Case _mouseState
             Case MouseState.Down
@@ -434,9 +434,9 @@ Public Class MetroPanelCategoryV
                 ColorBlend.Colors = New Color(2) {BackColorHover, BackColorHover, BackColorHover}
         End Select
         ColorBlend.Positions = New Single(2) {0.0F, 0.5F, 1.0F}
-        Dim LinearGradient As New LinearGradientBrush(gradientRectElFinal, Color.Black, Color.Black, 0F)
+        Dim LinearGradient As New LinearGradientBrush(gradientRect, Color.Black, Color.Black, 0F)
         LinearGradient.InterpolationColors = ColorBlend
-        G.FillRectangle(LinearGradient, gradientRectElFinal)
+        G.FillRectangle(LinearGradient, gradientRect)
         LinearGradient.Dispose()
 
         Dim PenLine As New Pen(LineColor, LineSize)

@@ -205,8 +205,8 @@ Public Class MetroSwitch
         ' gives 33 here and 50 below; width 50 gives 17 here.
         Dim oneThird As Integer = Me.Width / 3
         Dim oneHalf As Integer = Me.Width / 2
-        ' This holds half the height; the label y below halves it again.
-        Dim ontFourth As Integer = Me.Height / 2
+        ' The label y below halves this again.
+        Dim halfHeight As Integer = Me.Height / 2
         Dim rectAll As New Rectangle(New Point(0, 0), Me.Size)
         Dim rectLeft As New Rectangle(New Point(0, 0), New Size(oneThird, Me.Height))
         ' Width 100 puts this third at x 66, ending at 98 before the border column.
@@ -228,30 +228,27 @@ Public Class MetroSwitch
         G.FillRectangle(brushFill, rectAll)
         brushFill.Dispose()
 
-        Dim pen1 As New Pen(Me.BorderColor, 1)
-
-
         ' The middle third never gets its own color fill; it shows BackColor behind TextMiddle.
         If Me.Status = CurrentStatus.Left Then
             G.FillRectangle(New SolidBrush(Me.ColorRight), rectRight)
             ' The y value is a quarter of the height (height 20 gives 10 - 5 = 5). The x value
             ' keeps each label 2 pixels inside its third.
-            G.DrawString(Me.TextRight, Me.Font, Brushes.Black, New Point(Me.Width - oneThird + 2, ontFourth - (ontFourth / 2)))
-            G.DrawString(Me.TextMiddle, Me.Font, Brushes.Black, New Point(oneHalf - (oneThird / 2) + 2, ontFourth - (ontFourth / 2)))
+            G.DrawString(Me.TextRight, Me.Font, Brushes.Black, New Point(Me.Width - oneThird + 2, halfHeight - (halfHeight / 2)))
+            G.DrawString(Me.TextMiddle, Me.Font, Brushes.Black, New Point(oneHalf - (oneThird / 2) + 2, halfHeight - (halfHeight / 2)))
             ' The switch block is filled last so it covers its own third. That third's label is
             ' never drawn.
             G.FillRectangle(New SolidBrush(Me.ColorSwitch), rectLeft)
         ElseIf Me.Status = CurrentStatus.Middle Then
             G.FillRectangle(New SolidBrush(Me.ColorLeft), rectLeft)
             G.FillRectangle(New SolidBrush(Me.ColorRight), rectRight)
-            G.DrawString(Me.TextLeft, Me.Font, Brushes.Black, New Point(2, ontFourth - (ontFourth / 2)))
-            G.DrawString(Me.TextRight, Me.Font, Brushes.Black, New Point(Me.Width - oneThird + 2, ontFourth - (ontFourth / 2)))
+            G.DrawString(Me.TextLeft, Me.Font, Brushes.Black, New Point(2, halfHeight - (halfHeight / 2)))
+            G.DrawString(Me.TextRight, Me.Font, Brushes.Black, New Point(Me.Width - oneThird + 2, halfHeight - (halfHeight / 2)))
             G.FillRectangle(New SolidBrush(Me.ColorSwitch), rectMiddle)
 
         ElseIf Me.Status = CurrentStatus.Right Then
             G.FillRectangle(New SolidBrush(Me.ColorLeft), rectLeft)
-            G.DrawString(Me.TextLeft, Me.Font, Brushes.Black, New Point(2, ontFourth - (ontFourth / 2)))
-            G.DrawString(Me.TextMiddle, Me.Font, Brushes.Black, New Point(oneHalf - (oneThird / 2) + 2, ontFourth - (ontFourth / 2)))
+            G.DrawString(Me.TextLeft, Me.Font, Brushes.Black, New Point(2, halfHeight - (halfHeight / 2)))
+            G.DrawString(Me.TextMiddle, Me.Font, Brushes.Black, New Point(oneHalf - (oneThird / 2) + 2, halfHeight - (halfHeight / 2)))
             G.FillRectangle(New SolidBrush(Me.ColorSwitch), rectRight)
         End If
         If Me.DrawBorders = True Then
@@ -260,7 +257,6 @@ Public Class MetroSwitch
             G.DrawRectangle(New Pen(mBorderColor), New Rectangle(0, 0, (Me.Width - 1), (Me.Height - 1)))
 
         End If
-        pen1.Dispose()
         MyBase.OnPaint(e)
 
     End Sub
