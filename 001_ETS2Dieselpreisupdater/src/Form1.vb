@@ -92,22 +92,22 @@ Public Class Form1
         End Try
 
         Try
-            Dim lol = My.Computer.FileSystem.ReadAllText((My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\RenroNor\Dieselupdater\options.st"))
+            Dim options = My.Computer.FileSystem.ReadAllText((My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString & "\RenroNor\Dieselupdater\options.st"))
             ' With the "ets: " prefix and the "real:" flag removed, only the install path and any
-            ' leftover line breaks remain in lol.
-            lol = lol.Replace("ets: ", "")
+            ' leftover line breaks remain in options.
+            options = options.Replace("ets: ", "")
             Try
-                lol = lol.Replace("real: true", "")
+                options = options.Replace("real: true", "")
             Catch ex As Exception
 
             End Try
             Try
-                lol = lol.Replace("real: false", "")
+                options = options.Replace("real: false", "")
             Catch ex As Exception
 
             End Try
             ' If options.st is missing or unreadable, pfad_ets stays Nothing.
-            pfad_ets = lol
+            pfad_ets = options
         Catch ex As Exception
 
         End Try

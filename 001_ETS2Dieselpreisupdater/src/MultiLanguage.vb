@@ -56,7 +56,7 @@ Public Class MultiLanguage
             If strArray(i).StartsWith(";[") Then
                 ' Strips ";[" and cuts at "//", without trimming: ";[GermanDE //x" gives "GermanDE
                 ' ".
-                strArray(i) = strArray(i).Substring(2).ToString()
+                strArray(i) = strArray(i).Substring(2)
                 lastBracketPos = strArray(i).IndexOf("//")
                 If lastBracketPos <> -1 Then
                     strArray(i) = strArray(i).Substring(0, lastBracketPos)
@@ -182,7 +182,7 @@ Public Class MultiLanguage
 
 
         'Check if file is empty
-        If sContent.ToString = "" Then : Return -1 : End If
+        If sContent = "" Then : Return -1 : End If
 
         'Start counting
         iAnzahl = 0
@@ -222,18 +222,16 @@ Public Class MultiLanguage
 
     Private Function replaceParameters(ByVal parameters As System.Array, ByVal data As String) As String
         Dim sVars() As String = CType(parameters, String())
-        ' getVarCount uses no fields, so a fresh instance is enough here.
-        Dim ml As New MultiLanguage
         ' The leading space moves a "%var" at the start of the text off index 0 so getVarCount
         ' counts it. It is removed again at the end.
         data = data.Insert(0, " ")
 
         ' The number of arguments must equal the number of "%var" markers, otherwise the result is
         ' "Error".
-        If UBound(sVars) + 1 = ml.getVarCount(data) Then 'Check ob Parameter nummer gleich %var-Anzahl
+        If UBound(sVars) + 1 = getVarCount(data) Then 'Check ob Parameter nummer gleich %var-Anzahl
 
             Dim iPos As Integer
-            For i = 0 To ml.getVarCount(data) - 1
+            For i = 0 To getVarCount(data) - 1
                 ' Each pass fills the first remaining "%var", so arguments go in order: " Hi %var,
                 ' %var" with ("A","B") gives "Hi A, B".
                 iPos = data.IndexOf("%var")

@@ -16,19 +16,19 @@ Public Class Optionen
     End Sub
 
     ''' <summary>
-    ''' Replaces the 1-based line line__1 and rewrites the whole file with CRLF endings. The line is
-    ''' replaced only when the file has at least line__1 lines; otherwise the file is rewritten
-    ''' unchanged.
+    ''' Replaces the 1-based line lineNumber and rewrites the whole file with CRLF endings. The line
+    ''' is replaced only when the file has at least lineNumber lines; otherwise the file is
+    ''' rewritten unchanged.
     ''' </summary>
-    Private Sub ChangeLine(file As String, line__1 As UInt32, newvalue As String)
+    Private Sub ChangeLine(file As String, lineNumber As UInt32, newvalue As String)
         Dim sr As New System.IO.StreamReader([file])
         Dim lines As New List(Of String)
         While (Not sr.EndOfStream)
             lines.Add(sr.ReadLine())
         End While
         sr.Close()
-        If (lines.Count() >= line__1) Then
-            lines(line__1 - 1) = newvalue
+        If (lines.Count() >= lineNumber) Then
+            lines(lineNumber - 1) = newvalue
         End If
         Dim sw As New System.IO.StreamWriter([file])
         For Each line In lines
@@ -139,16 +139,13 @@ Public Class Optionen
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        Dim lang = ""
         Try
             ' "Germany" is accepted alongside "Deutsch". Every other item writes English, and the
             ' language is reinitialised even if the write fails.
             If ComboBox1.SelectedItem.ToString = "Germany" Or ComboBox1.SelectedItem.ToString = "Deutsch" Then
                 My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString + "\RenroNor\Dieselupdater\sprache.st", "Deutsch", False)
-                lang = "germany"
             Else
                 My.Computer.FileSystem.WriteAllText(My.Computer.FileSystem.SpecialDirectories.MyDocuments.ToString + "\RenroNor\Dieselupdater\sprache.st", "English", False)
-                lang = "english"
             End If
         Catch ex As Exception
 

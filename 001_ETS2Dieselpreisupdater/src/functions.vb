@@ -153,7 +153,7 @@ Module functions
 
     End Sub
 
-    Private Sub ChangeLine(file As String, line__1 As UInteger, newvalue As String)
+    Private Sub ChangeLine(file As String, lineNumber As UInteger, newvalue As String)
         'https://msdn.microsoft.com/en-us/library/cwhahh2k(v=vs.110).aspx
         Dim reader As New IO.StreamReader(file)
         Dim lines As New List(Of String)
@@ -161,7 +161,7 @@ Module functions
             lines.Add(reader.ReadLine())
         End While
         reader.Close()
-        If lines.Count >= line__1 Then lines(CInt(line__1) - 1) = newvalue
+        If lines.Count >= lineNumber Then lines(lineNumber - 1) = newvalue
         Dim writer As New IO.StreamWriter(file)
         For Each line In lines
             writer.WriteLine(line)
