@@ -28,20 +28,7 @@ Public Class MetroButton
         SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
         Me.DoubleBuffered = True
 
-        'Normal
-        Dim NormalDown As Integer = 20
-        ' Each channel is lowered by 20 and clamped at 0. A channel of 15 becomes 0 instead of
-        ' going negative, which FromArgb would reject.
-        Dim DownR As Integer = Me.BackColor.R - NormalDown
-        Dim DownG As Integer = Me.BackColor.G - NormalDown
-        Dim DownB As Integer = Me.BackColor.B - NormalDown
-        If DownR < 0 Then DownR = 0
-        If DownG < 0 Then DownG = 0
-        If DownB < 0 Then DownB = 0
-        ' FromArgb with three values gives alpha 255, so the shade is opaque even when BackColor
-        ' is not.
-        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
-        ' The pressed, hover and border shades are derived from the start BackColor as well.
+        ' The normal, pressed, hover and border shades are derived from the start BackColor.
         OnBackColorChanged(EventArgs.Empty)
 
         Me.Size = New Size(105, 27)
@@ -112,6 +99,8 @@ Public Class MetroButton
     Protected Overrides Sub OnBackColorChanged(ByVal e As System.EventArgs)
         'Normal
         Dim NormalDown As Integer = 20
+        ' Each channel is lowered and clamped at 0, since FromArgb rejects negatives; with three
+        ' values FromArgb gives alpha 255, so the shades are opaque even when BackColor is not.
         ' Example for BackColor (104, 33, 122): normal (84, 13, 102), pressed (74, 3, 92), hover
         ' (94, 23, 112), border (74, 3, 92).
         Dim DownR As Integer = Me.BackColor.R - NormalDown

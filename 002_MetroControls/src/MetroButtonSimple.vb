@@ -26,17 +26,8 @@ Public Class MetroButtonSimple
         SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
         Me.DoubleBuffered = True
 
-        'Normal
-        Dim NormalDown As Integer = 20
-        ' The normal shade is BackColor lowered by 20 per channel, clamped at 0.
-        Dim DownR As Integer = Me.BackColor.R - NormalDown
-        Dim DownG As Integer = Me.BackColor.G - NormalDown
-        Dim DownB As Integer = Me.BackColor.B - NormalDown
-        If DownR < 0 Then DownR = 0
-        If DownG < 0 Then DownG = 0
-        If DownB < 0 Then DownB = 0
-        bp_BackgroundColorNormal = Color.FromArgb(DownR, DownG, DownB)
-        ' The border shade is derived from the start BackColor as well.
+        ' The normal shade (BackColor lowered by 20 per channel, clamped at 0) and the border
+        ' shade are derived from the start BackColor.
         OnBackColorChanged(EventArgs.Empty)
 
         Me.Size = New Size(122, 27)

@@ -105,7 +105,8 @@ Public Class MetroProgressbar
 
     ''' <summary>
     ''' Darkens each channel of BackColor by 20, floored at 0. For example (30, 10, 200) becomes
-    ''' (10, 0, 180). It runs in the constructor so _backColorNormal is set before the first paint.
+    ''' (10, 0, 180). It runs in the constructor, so _backColorNormal is set before the first paint,
+    ''' and on every BackColor change.
     ''' </summary>
     Private Sub SetBackColorNormal()
         Dim by As Integer = 20
@@ -122,14 +123,7 @@ Public Class MetroProgressbar
     ''' Recomputes _backColorNormal, replacing any colour set earlier through BackColorNormal.
     ''' </summary>
     Protected Overrides Sub OnBackColorChanged(e As EventArgs)
-        Dim by As Integer = 20
-        Dim lR As Integer = (Me.BackColor.R - by)
-        Dim lG As Integer = (Me.BackColor.G - by)
-        Dim lB As Integer = (Me.BackColor.B - by)
-        If lR < 0 Then lR = 0
-        If lG < 0 Then lG = 0
-        If lB < 0 Then lB = 0
-        _backColorNormal = Color.FromArgb(lR, lG, lB)
+        SetBackColorNormal()
         MyBase.OnBackColorChanged(e)
     End Sub
 
